@@ -154,6 +154,7 @@ Module modMT0312
 
     Public gstrIniプリンター As String = ""
     Public gdtbPrint As DataTable = Nothing              'コントロールにデータ設定
+    Public gdtbColor As DataTable = Nothing              '色名称（その他名称 MAIN 5 の SUB, NM）
 
     'ファンクションキーの色設定
     Public gcolFフリー As Color = Color.Black ' && H0&           '  F1
@@ -1066,6 +1067,17 @@ Module modMT0312
         End If
         Return ""
 
+    End Function
+
+    ''' <summary>
+    ''' Returns the name (second column) of the row of dtbName whose code (first column) is objKey,
+    ''' "" when there is none.
+    ''' </summary>
+    Public Function fncGetNM_MyTable(ByVal dtbName As DataTable, ByVal objKey As Object) As String
+        For Each drName As DataRow In dtbName.Rows
+            If drName(0) = objKey Then Return CStr(drName(1))
+        Next
+        Return ""
     End Function
 
     ''' <summary>
