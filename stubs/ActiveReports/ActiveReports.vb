@@ -335,6 +335,7 @@ Namespace Viewer
                 Next
             Next
             Text = sbText.ToString
+            [Select](0, 0)
         End Sub
     End Class
 

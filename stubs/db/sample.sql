@@ -1,5 +1,8 @@
 -- Sample rows of company 1: system master, options, names, masters, a set, and slips of store 1.
-INSERT INTO SYSTM VALUES (1, 1, 50);
+INSERT INTO SYSTM VALUES (1, 1, 50), (2, 0, 0);
+-- Company 2 turns options 23, 34, 40 and 101 on and leaves the others out; company 3 has no system master.
+INSERT INTO SNAME VALUES (2, 999, 23, '使用', 1), (2, 999, 34, '数量小数', 1), (2, 999, 40, '商品店舗', 1),
+  (2, 999, 101, 'オプション', 3);
 INSERT INTO SNAME SELECT 1, 999, seq, 'オプション', 0 FROM seq_101_to_114;
 INSERT INTO SNAME VALUES (1, 999, 23, '使用', 0), (1, 999, 24, '異仕入', 0), (1, 999, 27, '全店', 0),
   (1, 999, 34, '数量小数', 0), (1, 999, 40, '商品店舗', 0), (1, 999, 49, '色', 0), (1, 999, 50, 'サイズ', 0),

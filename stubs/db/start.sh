@@ -3,10 +3,10 @@
 # creates the database MATE and its user, loads db/schema.sql in sql_mode ORACLE and the sample rows.
 set -e
 cd "$(dirname "$0")"
-if ! mariadb-admin ping --silent 2>/dev/null; then
+if ! mariadb-admin ping --silent >/dev/null 2>&1; then
   mkdir -p /run/mysqld && chown mysql:mysql /run/mysqld
   (mariadbd-safe --user=mysql --bind-address=127.0.0.1 >/dev/null 2>&1 &)
-  for i in $(seq 60); do mariadb-admin ping --silent 2>/dev/null && break; sleep 1; done
+  for i in $(seq 60); do mariadb-admin ping --silent >/dev/null 2>&1 && break; sleep 1; done
 fi
 mariadb -uroot <<'SQL'
 DROP DATABASE IF EXISTS MATE;
