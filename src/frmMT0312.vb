@@ -30,7 +30,6 @@ Public Class frmMT0312
     Public Sub New()
         Text = gstrPGMID & " " & gstr印字処理
         ClientSize = New Size(480, 110)
-        KeyPreview = True
         Controls.Add(New Label With {.Text = "店舗", .Location = New Point(20, 23), .AutoSize = True})
         txt店舗.Text = gintIni店舗.ToString
         Controls.Add(txt店舗)
@@ -43,9 +42,8 @@ Public Class frmMT0312
         cntFP.cntsubFP_Disp(5)
     End Sub
 
-    Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-        MyBase.OnKeyDown(e)
-        Select Case e.KeyCode - Keys.F1 + 1
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        Select Case keyData - Keys.F1 + 1
             Case F終了
                 Close()
             Case F印刷
@@ -56,7 +54,10 @@ Public Class frmMT0312
                     MessageBox.Show("印刷済フラグを更新できませんでした。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
                 subGuide()
+            Case Else
+                Return MyBase.ProcessCmdKey(msg, keyData)
         End Select
-    End Sub
+        Return True
+    End Function
 
 End Class

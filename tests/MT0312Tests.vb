@@ -27,7 +27,7 @@ Public Class MT0312Tests
     Private Shared Function fncPress(ByVal keyPressed As Keys, ByVal strTenpo As String, ByVal dlgAnswer As DialogResult) As List(Of String)
         Using frmMain As New frmMT0312, dlgShown As New Dialogs(dlgAnswer)
             frmMain.Controls.OfType(Of TextBox).First.Text = strTenpo
-            GetType(Form).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmMain, {New KeyEventArgs(keyPressed)})
+            GetType(Form).GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmMain, {New Message, keyPressed})
             Return dlgShown.Said
         End Using
     End Function

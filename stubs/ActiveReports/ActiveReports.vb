@@ -218,8 +218,10 @@ Public Class ActiveReport
             subNewPage(0, 0)
             subPrint(Sections.OfType(Of ReportHeader).First, 0, 0)
             For r As Integer = 0 To intLast
+                Dim drNow As DataRow = mdtbData.Rows(r)
+                Dim drLast As DataRow = mdtbData.Rows(Math.Max(r - 1, 0))
                 Dim intBreak As Integer = If(r = 0, 0, mlstHeaders.FindIndex(
-                    Function(h) h.DataField <> "" AndAlso Not mdtbData.Rows(r)(h.DataField).Equals(mdtbData.Rows(r - 1)(h.DataField))))
+                    Function(h) h.DataField <> "" AndAlso Not drNow(h.DataField).Equals(drLast(h.DataField))))
                 If intBreak < 0 Then intBreak = intGroups
                 For i As Integer = intGroups - 1 To intBreak Step -1
                     If r > 0 Then subPrintFooter(lstFooters(i), i, r - 1)
