@@ -218,22 +218,26 @@ Public Class ActiveReport
             subNewPage(0, 0)
             subPrint(Sections.OfType(Of ReportHeader).First, 0, 0)
             For r As Integer = 0 To intLast
-                Dim drNow As DataRow = mdtbData.Rows(r)
-                Dim drLast As DataRow = mdtbData.Rows(Math.Max(r - 1, 0))
-                Dim intBreak As Integer = If(r = 0, 0, mlstHeaders.FindIndex(
-                    Function(h) h.DataField <> "" AndAlso Not drNow(h.DataField).Equals(drLast(h.DataField))))
-                If intBreak < 0 Then intBreak = intGroups
-                For i As Integer = intGroups - 1 To intBreak Step -1
-                    If r > 0 Then subPrintFooter(lstFooters(i), i, r - 1)
-                Next
+                Dim intBreak As Integer = 0
+                If r > 0 Then
+                    Dim drNow As DataRow = mdtbData.Rows(r)
+                    Dim drLast As DataRow = mdtbData.Rows(r - 1)
+                    intBreak = mlstHeaders.FindIndex(Function(h) h.DataField <> "" AndAlso Not drNow(h.DataField).Equals(drLast(h.DataField)))
+                    If intBreak < 0 Then intBreak = intGroups
+                    For i As Integer = intGroups - 1 To intBreak Step -1
+                        subPrintFooter(lstFooters(i), i, r - 1)
+                    Next
+                End If
                 For i As Integer = intBreak To intGroups - 1
                     subPrint(mlstHeaders(i), r, i, i)
                 Next
                 subPrint(Sections.OfType(Of Detail).First, r, intGroups)
             Next
-            For i As Integer = intGroups - 1 To 0 Step -1
-                If intLast >= 0 Then subPrintFooter(lstFooters(i), i, intLast)
-            Next
+            If intLast >= 0 Then
+                For i As Integer = intGroups - 1 To 0 Step -1
+                    subPrintFooter(lstFooters(i), i, intLast)
+                Next
+            End If
             subPrint(Sections.OfType(Of ReportFooter).First, intLast, 0)
             subPrint(Sections.OfType(Of PageFooter).First, intLast, 0)
         Next
