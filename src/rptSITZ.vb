@@ -103,10 +103,13 @@ Public Class rptSITZ
 
     Private Sub GroupHeader5_AfterPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.AfterPrint
 
-        ' Counters reset as each voucher header prints, so row numbering restarts at 1 for every
-        ' voucher and the memo lands on its first row.
-        mintLineCnt = 0
-        mintLineGyo = 0
+        ' Counters reset as each voucher header prints on the voucher's first page, so row numbering
+        ' restarts at 1 for every voucher and the memo lands on its first row; a header repeated on
+        ' the voucher's next page keeps the running count.
+        If CInt(Me.txtPageNum.Text) = 1 Then
+            mintLineCnt = 0
+            mintLineGyo = 0
+        End If
 
 
     End Sub

@@ -259,17 +259,17 @@ Public Class ActiveReport
         Document.Pages.Add(New Page)
         subPrint(Sections.OfType(Of PageHeader).First, r, 0)
         For i As Integer = 0 To intOpen - 1
-            If mlstHeaders(i).RepeatStyle <> RepeatStyle.None Then subPrint(mlstHeaders(i), r, 0, -1, True)
+            If mlstHeaders(i).RepeatStyle <> RepeatStyle.None Then subPrint(mlstHeaders(i), r, 0)
         Next
     End Sub
 
     ''' <summary>
     ''' Prints a section for row r: a new page first where one is due (intOpen groups stay open on
-    ''' it), then binding, Format, BeforePrint, the page, and AfterPrint unless the section is a
-    ''' header printed again. intStart is the group whose header starts it here.
+    ''' it), then binding, Format, BeforePrint, the page, and AfterPrint, a header printed again on a
+    ''' new page too. intStart is the group whose header starts it here.
     ''' </summary>
     Private Sub subPrint(ByVal secPrint As Section, ByVal r As Integer, ByVal intOpen As Integer,
-                         Optional ByVal intStart As Integer = -1, Optional ByVal blnRepeat As Boolean = False)
+                         Optional ByVal intStart As Integer = -1)
         If mblnBreak OrElse ((secPrint.NewPage And NewPage.Before) <> 0 AndAlso mblnBody) Then subNewPage(r, intOpen)
         If intStart >= 0 Then
             mintStartRow(intStart) = r
@@ -286,7 +286,7 @@ Public Class ActiveReport
             dicTexts(ctlShown.Name) = ctlShown.Text
         Next
         Document.Pages.Last.Add(dicTexts)
-        If Not blnRepeat Then secPrint.RaiseAfterPrint()
+        secPrint.RaiseAfterPrint()
         mblnBreak = (secPrint.NewPage And NewPage.After) <> 0
         If TypeOf secPrint Is Detail OrElse TypeOf secPrint Is GroupFooter Then mblnBody = True
     End Sub
