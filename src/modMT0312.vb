@@ -1098,12 +1098,15 @@ Module modMT0312
                 .CommandText = strSQL
                 .Connection = gobjCommDB.mcnnMate
             End With
-            ' The reader is only opened and no row is read, so an empty SITZN table still returns
-            ' True. Any exception, such as a missing table, returns False.
+            ' The reader is opened and closed again with no row read, so an empty SITZN table still
+            ' returns True. Any exception, such as a missing table, returns False.
             rdrADO = cmmADO.ExecuteReader
+            rdrADO.Close()
             Check_SITZN = True
         Catch ex As Exception
             Return False
+        Finally
+            cmmADO.Dispose()
         End Try
 
     End Function

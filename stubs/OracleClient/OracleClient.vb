@@ -51,6 +51,10 @@ Public Class OracleDataReader
 
     Friend ReadOnly mdtbRows As New DataTable
 
+    Public Sub Close()
+        mdtbRows.Clear()
+    End Sub
+
 End Class
 
 Public Class OracleDataAdapter
@@ -70,6 +74,7 @@ Public Class OracleDataAdapter
 End Class
 
 Public Class OracleCommand
+    Inherits ComponentModel.Component
 
     Public Property CommandText As String
     Public Property Connection As OracleConnection
