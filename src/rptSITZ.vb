@@ -3,13 +3,13 @@ Public Class rptSITZ
     Private mintLineCnt As Integer = 0              '行数カウンタ
     Private mintLineGyo As Integer = 0              '行連番
     ''' <summary>
-    ''' Handles report's DataInitilize event.
+    ''' Handles report's DataInitialize event.
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     ''' 
-    Private Sub rptMT0401_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub rptSITZ_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
 
         'リポートグループの設定
         With Me.GroupHeader2                                'GroupHeader2 (仕入先Br)
@@ -73,7 +73,7 @@ Public Class rptSITZ
 
     End Sub
 
-    Private Sub GroupHeader1_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader1.Format
+    Private Sub GroupHeader1_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader1.Format
 
     End Sub
 
