@@ -22,7 +22,7 @@ Module modMT0312
     Public gintIni端末 As Integer
     Public gstrIni端末名称 As String
     Public glngIni担当者 As Long
-    Public gintInt複数起動 As Integer
+    Public gintIni複数起動 As Integer
     Public gstrIniオラクル As String
     Public gstrIniCSV_READ_PATH As String
     Public gstrIniCSV_READ_PATHLast As String
@@ -177,9 +177,9 @@ Module modMT0312
     Public gstr印字処理 As String = "[ 印字処理 ]"
 
     ''' <summary>
-    ''' Index 10 gives 11 elements, 0 to 10, which covers C_MAX_項目 = 10.
+    ''' Elements 0 to C_MAX_項目, one for each item.
     ''' </summary>
-    Public gudt項目Data(10) As 項目
+    Public gudt項目Data(C_MAX_項目) As 項目
     Public genmMode As 処理Mode = modMT0312.処理Mode.新規
     Public gblnFlgGuidMsg残す As Boolean = False  'F2,F3,F4ガイドの判断
     ''' <summary>
@@ -241,7 +241,7 @@ Module modMT0312
         gintIni端末 = gobjCommDB.Xml初期設定.Xml端末
         gstrIni端末名称 = gobjCommDB.Xml初期設定.Xml端末名称
         glngIni担当者 = gobjCommDB.Xml初期設定.Xml担当者
-        gintInt複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
+        gintIni複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
         gstrIniCSV_READ_PATH = gobjCommDB.Xml初期設定.XmlCSV_READ_PATH
         gstrIniCSV_READ_PATHLast = gobjCommDB.Xml初期設定.XmlCSV_READ_PATHLast
