@@ -38,7 +38,7 @@ Public Class MT0312Tests
     End Function
 
     <Fact>
-    Public Sub J1_StartReadsTheSettingsTheDatabaseAndTheOptions()
+    Public Sub Start_ReadsTheSettingsTheDatabaseAndTheOptions()
         Assert.True(frmMT0312.fncStart())
         Assert.Equal({1, 1, 1, 100}, {gintIni会社, gintIni店舗, gintIni端末, CInt(glngIni担当者)})
         Assert.True(gblnIni実行chk)
@@ -94,7 +94,7 @@ Public Class MT0312Tests
     End Sub
 
     <Fact>
-    Public Sub J2_F9PrintsThisTerminalsSlipsAndMarksThemPrintedOnYes()
+    Public Sub F9_PrintsThisTerminalsSlipsAndMarksThemPrintedOnYes()
         Dim intSlips() As Integer = {1001, 1002, 1003, 1004}
         Try
             Assert.Equal({"印刷プレビュー"}, fncPress(Keys.F9, "1", DialogResult.No))
@@ -127,7 +127,7 @@ Public Class MT0312Tests
     End Sub
 
     <Fact>
-    Public Sub J3_NowSQLPrintsTheKeyedSlipWhateverItsPrintState()
+    Public Sub NowSQL_PrintsTheKeyedSlipWhateverItsPrintState()
         With gobjSITZ.mudtKey
             .intS_DATE = 20261201
             .intTENPO = 1
@@ -145,7 +145,7 @@ Public Class MT0312Tests
     End Sub
 
     <Fact>
-    Public Sub J4_CheckBaraTellsTheFirstProblemOfASet()
+    Public Sub CheckBara_TellsTheFirstProblemOfASet()
         Assert.Equal("", fncCheck_Bara(1, 4900000000900))
         Assert.Equal("商品マスターに該当バラ商品の登録がありません。", fncCheck_Bara(1, 4900000000901))
         Assert.Equal("セットマスターにバラ商品の登録がありません。", fncCheck_Bara(1, 4900000000001))
@@ -158,7 +158,7 @@ Public Class MT0312Tests
     End Sub
 
     <Fact>
-    Public Sub J5_AddBaraSplitsASetLineIntoItsSingleItems()
+    Public Sub AddBara_SplitsASetLineIntoItsSingleItems()
         Dim udtM As New Data_M With {.intLine = 5, .lngJAN = 4900000000900, .decNKOSU = 3, .intTAXKUBN = 0}
         Dim lstBara As New List(Of Data_M)
         Assert.Equal(2, fncAdd仕入バラ(udtM, lstBara, 1))
@@ -176,14 +176,14 @@ Public Class MT0312Tests
     End Sub
 
     <Fact>
-    Public Sub J6_ClearTEmptiesASlipsTotals()
+    Public Sub ClearT_EmptiesASlipsTotals()
         Dim udtT As New Data_T With {.intGYO = 3, .decTKOSU = 5, .decTDKEIN = 700, .decTUKEIN = 1050, .strMEMO = "至急", .intDENPR = 2}
         subClearT(udtT)
         Assert.Equal(New Data_T With {.strMEMO = " "}, udtT)
     End Sub
 
     <Fact>
-    Public Sub J7_SizeAndColourNamesComeFromTheMastersUnlessTheOptionsKeepTheSlips()
+    Public Sub Names_SizeAndColourComeFromTheMastersUnlessTheOptionsKeepTheSlips()
         Assert.Equal({"Ｍ", ""}, {fncGetSIZE_NM(6, 2), fncGetSIZE_NM(6, 9)})
         Try
             For Each blnKeep As Boolean In {False, True}
